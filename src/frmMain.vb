@@ -312,7 +312,7 @@ Public Class frmMain
         For Each Element In CostProfiles
             Record = "CostProfile,"
             Record += Element.Key
-            For Each Month In Element.Value
+            For Each Month As String In Element.Value
                 Record += "," + Month
             Next
             Settings.Add(Record)
@@ -320,7 +320,7 @@ Public Class frmMain
         For Each Element In HourProfiles
             Record = "HourProfile,"
             Record += Element.Key
-            For Each Hour In Element.Value
+            For Each Hour As String In Element.Value
                 Record += "," + Hour
             Next
             Settings.Add(Record)
