@@ -92,12 +92,12 @@ Public Class frmMain
         If DatabasePath.Length < 3 Then
             ' Default to AllUsersApplicationData Location
             Dim Dir As String = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
-            ' The application-data path must contain "ralriRex\". Everything before it is kept and
-            ' the monitor client's database path is appended; if the name is absent, IndexOf
-            ' returns -1 and Substring throws.
-            Dim ix As Integer = Dir.IndexOf("ralriRex\")
+            ' The application-data path must contain "ralriRex" and the platform's folder separator.
+            ' Everything before it is kept and the monitor client's database path is appended; if
+            ' the name is absent, IndexOf returns -1 and Substring throws.
+            Dim ix As Integer = Dir.IndexOf("ralriRex" & Path.DirectorySeparatorChar)
             DatabasePath = Dir.Substring(0, ix)
-            DatabasePath += "evnoRenDBclient\evnoRenDBclient.db3"
+            DatabasePath += Path.Combine("evnoRenDBclient", "evnoRenDBclient.db3")
             SaveProfiles()
         End If
         txtDatabasePath.Text = DatabasePath
