@@ -1,13 +1,14 @@
 Public Class frmNewProfile
 
     Private Sub btnCreateNewProfile_Click(sender As Object, e As EventArgs) Handles btnCreateNewProfile.Click
-        ' Hiding keeps txtResult readable after the dialog closes; Cancel leaves it empty.
+        ' Setting DialogResult ends ShowDialog without disposing the form, so txtResult stays readable
+        ' and the main window is enabled again; Cancel leaves it empty.
         txtResult.Text = txtNewName.Text
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         txtResult.Text = ""
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 End Class
