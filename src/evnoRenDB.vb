@@ -57,6 +57,7 @@ Public Class evnoRenDB
             dtDate = Now
             MainForm.tenLog("Could not retrieve First Record Date from the DB")
         End If
+        rdr.Close()
         conn.Close()
         Return dtDate
 
@@ -79,6 +80,7 @@ Public Class evnoRenDB
             dtDate = Now
             MainForm.tenLog("Could not retrieve Last Record Date from the DB")
         End If
+        rdr.Close()
         conn.Close()
         Return dtDate
     End Function
@@ -117,6 +119,7 @@ Public Class evnoRenDB
             result.LastSecs = rdr("CH" & Channel.ToString & "LastSecs")
             resultColl.Add(result)
         End While
+        rdr.Close()
         conn.Close()
         Return resultColl
     End Function

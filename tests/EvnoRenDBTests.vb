@@ -22,4 +22,39 @@ Public Class EvnoRenDBTests
             Assert.Equal(300 * 3599 / 3600000, Hour0.kWs, 9)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' InsertRow replaces the row of its hour and Clear empties the table, on a database opened as
+    ''' OpenDatabase opens it.
+    ''' </summary>
+    <Fact>
+    Sub InsertRowReplacesItsHourAndClearEmptiesTheTable()
+        Using Form As frmMain = StartForm(Settings(MakeDatabase(CleanHours(1, 1, 1))))
+            For ix = 0 To 1995
+                db.Record(ix) = 0
+            Next
+            db.Record(0) = New Date(2026, 11, 1, 1, 0, 0).ToOADate()
+            db.Record(1) = 2026
+            db.Record(2) = 11
+            db.Record(3) = 1
+            db.Record(4) = 1
+            ' Channel 1's ten fields start at index 5: FirstSecs, LastSecs and kWs are 7 to 9.
+            db.Record(7) = 3600
+            db.Record(8) = 7200
+            db.Record(9) = 2.5
+            Assert.Equal(1, db.InsertRow())
+            ' The new row is read after the others.
+            Dim Records As List(Of DbRecord) = db.GetChannelRecords(New Date(2026, 11, 1), New Date(2026, 11, 1), 1)
+            Assert.Equal({0, 2, 1}, Records.Select(Function(Record) Record.Hour))
+            Assert.Equal({1.0, 1.0, 2.5}, Records.Select(Function(Record) Record.kWs))
+            Assert.Equal({3600, 7200}, {Records(2).FirstSecs, Records(2).LastSecs})
+
+            db.Clear()
+            Assert.Empty(db.GetChannelRecords(New Date(2026, 11, 1), New Date(2026, 11, 1), 1))
+            ' An empty table gives the current time, and says so in the log.
+            Dim Before As Date = Now
+            Assert.InRange(db.GetFirstRecordDate(), Before, Now)
+            Assert.EndsWith("Could not retrieve First Record Date from the DB", Form.lstLog.Items(Form.lstLog.Items.Count - 1))
+        End Using
+    End Sub
 End Class
