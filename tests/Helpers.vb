@@ -102,4 +102,18 @@ Friend Module Helpers
             End Sub
         Tmr.Start()
     End Sub
+
+    ''' <summary>
+    ''' Raises the grid's CellContentClick as a click on that cell's content does.
+    ''' </summary>
+    Sub ClickCell(Grid As DataGridView, Column As Integer, Row As Integer)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {New DataGridViewCellEventArgs(Column, Row)})
+    End Sub
+
+    ''' <summary>
+    ''' The lines of the saved settings file that start with Start.
+    ''' </summary>
+    Function SavedLines(Form As frmMain, Start As String) As String()
+        Return File.ReadAllLines(Form.GetSettingsPath()).Where(Function(Line) Line.StartsWith(Start)).ToArray()
+    End Function
 End Module
