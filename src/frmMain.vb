@@ -568,6 +568,8 @@ Public Class frmMain
             cboCostProfiles.Items.Add(Key)
             cboProfileToUse.Items.Add(Key)
         Next
+        ' Clearing the list drops the choice, so the profile in use is chosen again.
+        cboProfileToUse.SelectedIndex = cboProfileToUse.FindStringExact(CostProfileToUse)
     End Sub
 
     ''' <summary>

@@ -119,6 +119,9 @@ Public Class ProfileTests
             Form.btnDeleteCostProfile.PerformClick()
             Assert.Equal({"defCost"}, Form.CostProfiles.Keys)
             Assert.Equal(1, SavedLines(Form, "CostProfile,").Length)
+            ' The profile chosen for the report stays chosen through these changes.
+            Form.btnReadData.PerformClick()
+            Assert.Contains("Cost Profile: defCost", Form.rtfReport.Text)
         End Using
     End Sub
 
