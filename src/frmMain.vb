@@ -574,25 +574,11 @@ Public Class frmMain
 
     ''' <summary>
     ''' Removes the entry and adds it again under the same name, because Dictionary.Add throws on an
-    ''' existing key.
+    ''' existing key. The boxes are read first, so a non-numeric entry throws before the removal.
     ''' </summary>
     Private Sub btnUpdateRateProfile_Click(sender As Object, e As EventArgs) Handles btnUpdateRateProfile.Click
         Dim Name As String
         Name = cboRateProfiles.Items(cboRateProfiles.SelectedIndex)
-        If (RateProfiles.Keys).Contains(Name) Then
-            ' Delete the old
-            RateProfiles.Remove(Name)
-        Else
-            tenLog("Cannot Update Rate Profile " + Name + " because it was not found")
-            Exit Sub
-        End If
-
-        tenDebug("Creating new Rate Profile: " + Name)
-        If (RateProfiles.Keys).Contains(Name) Then
-            tenLog("A Rate Profile with the name " + Name + " already exists")
-            Exit Sub
-        End If
-
         Dim NewProfile As RateProfile
         NewProfile = New RateProfile
         NewProfile.BaseRate = CDbl(txtBaseRate.Text)
@@ -606,6 +592,20 @@ Public Class frmMain
         Rates(1) = CDbl(txtRate2.Text)
         Rates(2) = CDbl(txtRate3.Text)
         NewProfile.Rates = Rates
+
+        If (RateProfiles.Keys).Contains(Name) Then
+            ' Delete the old
+            RateProfiles.Remove(Name)
+        Else
+            tenLog("Cannot Update Rate Profile " + Name + " because it was not found")
+            Exit Sub
+        End If
+
+        tenDebug("Creating new Rate Profile: " + Name)
+        If (RateProfiles.Keys).Contains(Name) Then
+            tenLog("A Rate Profile with the name " + Name + " already exists")
+            Exit Sub
+        End If
 
         RateProfiles.Add(Name, NewProfile)
         SaveProfiles()

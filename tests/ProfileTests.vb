@@ -22,6 +22,10 @@ Public Class ProfileTests
 
             Form.btnUpdateRateProfile.PerformClick()
             Assert.Equal({"RateProfile,cheap,0.5,1,2,100,0.08,0.2,0.3"}, SavedLines(Form, "RateProfile,cheap,"))
+            ' A value that is not a number stops the update and keeps the profile.
+            Form.txtThreshold1.Text = "one"
+            Assert.Throws(Of InvalidCastException)(Sub() Form.btnUpdateRateProfile.PerformClick())
+            Assert.Equal({"defRate", "cheap"}, Form.RateProfiles.Keys)
 
             Form.cboRateProfiles.SelectedItem = "defRate"
             Answer(Form, "No")
