@@ -276,16 +276,16 @@ Public Class frmMain
                     Dim Profile As RateProfile
                     Dim Thresholds(2) As Integer
                     Dim Rates(2) As Double
-                    ' These are implicit conversions from text; a non-numeric field throws
-                    ' InvalidCastException.
-                    Profile.BaseRate = Items(2)
+                    ' These are conversions from text, the rates in the invariant culture that
+                    ' SaveProfiles writes; a non-numeric field throws.
+                    Profile.BaseRate = Double.Parse(Items(2), CultureInfo.InvariantCulture)
                     Thresholds(0) = Items(3)
                     Thresholds(1) = Items(4)
                     Thresholds(2) = Items(5)
                     Profile.Thresholds = Thresholds
-                    Rates(0) = Items(6)
-                    Rates(1) = Items(7)
-                    Rates(2) = Items(8)
+                    Rates(0) = Double.Parse(Items(6), CultureInfo.InvariantCulture)
+                    Rates(1) = Double.Parse(Items(7), CultureInfo.InvariantCulture)
+                    Rates(2) = Double.Parse(Items(8), CultureInfo.InvariantCulture)
                     Profile.Rates = Rates
                     RateProfiles.Add(Items(1), Profile)
                 Case "DATABASEPATH"
@@ -328,13 +328,13 @@ Public Class frmMain
         For Each Element In RateProfiles
             Record = "RateProfile,"
             Record += Element.Key
-            Record += "," + Element.Value.BaseRate.ToString
+            Record += "," + Element.Value.BaseRate.ToString(CultureInfo.InvariantCulture)
             Record += "," + Element.Value.Thresholds(0).ToString
             Record += "," + Element.Value.Thresholds(1).ToString
             Record += "," + Element.Value.Thresholds(2).ToString
-            Record += "," + Element.Value.Rates(0).ToString
-            Record += "," + Element.Value.Rates(1).ToString
-            Record += "," + Element.Value.Rates(2).ToString
+            Record += "," + Element.Value.Rates(0).ToString(CultureInfo.InvariantCulture)
+            Record += "," + Element.Value.Rates(1).ToString(CultureInfo.InvariantCulture)
+            Record += "," + Element.Value.Rates(2).ToString(CultureInfo.InvariantCulture)
             Settings.Add(Record)
         Next
         Settings.Add("DatabasePath," + DatabasePath)

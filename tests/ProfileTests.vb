@@ -42,6 +42,17 @@ Public Class ProfileTests
             Assert.Equal({"cheap"}, Form.RateProfiles.Keys)
             Assert.Equal({0.08, 0.2, 0.3}, Form.RateProfiles("cheap").Rates)
             Assert.Equal({1, 2, 100}, Form.RateProfiles("cheap").Thresholds)
+
+            ' The file keeps its decimal points under a culture that writes decimal commas.
+            Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Form.SaveProfiles()
+                Form.GetSavedProfiles()
+                Assert.Equal({0.08, 0.2, 0.3}, Form.RateProfiles("cheap").Rates)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = Culture
+            End Try
         End Using
     End Sub
 
