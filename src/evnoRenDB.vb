@@ -42,7 +42,7 @@ Public Class evnoRenDB
         conn.Open()
         cmd = New SQLiteCommand
         cmd.Connection = conn
-        cmd.CommandText = "SELECT DateTime FROM HourlyData LIMIT 1;"
+        cmd.CommandText = "SELECT DateTime FROM HourlyData ORDER BY DateTime LIMIT 1;"
         rdr = cmd.ExecuteReader()
         Dim sDate As String
         Dim dbl As Double
@@ -87,7 +87,7 @@ Public Class evnoRenDB
 
     Friend Function GetChannelRecords(FirstDate As Date, LastDate As Date, Channel As Integer) As List(Of DbRecord)
         conn.Open()
-        Dim SQLRawText As String = "SELECT DateTime,Year,Month,Day,Hour,CH@@1kWs,CH@@1FirstWs,CH@@1LastWs,CH@@1FirstSecs,CH@@1LastSecs FROM HourlyData WHERE DateTime >= @FirstDate and DateTime <= @LastDate;"
+        Dim SQLRawText As String = "SELECT DateTime,Year,Month,Day,Hour,CH@@1kWs,CH@@1FirstWs,CH@@1LastWs,CH@@1FirstSecs,CH@@1LastSecs FROM HourlyData WHERE DateTime >= @FirstDate and DateTime <= @LastDate ORDER BY DateTime;"
         ' Column names cannot be parameters, so the channel number is spliced in: channel 3 gives
         ' CH3kWs.
         SQLRawText = SQLRawText.Replace("@@1", Channel.ToString)

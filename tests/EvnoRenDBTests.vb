@@ -33,21 +33,22 @@ Public Class EvnoRenDBTests
             For ix = 0 To 1995
                 db.Record(ix) = 0
             Next
-            db.Record(0) = New Date(2026, 11, 1, 1, 0, 0).ToOADate()
+            db.Record(0) = New Date(2026, 11, 1).ToOADate()
             db.Record(1) = 2026
             db.Record(2) = 11
             db.Record(3) = 1
-            db.Record(4) = 1
+            db.Record(4) = 0
             ' Channel 1's ten fields start at index 5: FirstSecs, LastSecs and kWs are 7 to 9.
-            db.Record(7) = 3600
-            db.Record(8) = 7200
+            db.Record(7) = 10
+            db.Record(8) = 3610
             db.Record(9) = 2.5
             Assert.Equal(1, db.InsertRow())
-            ' The new row is read after the others.
+            ' The new row is stored after the others and still read in date order.
+            Assert.Equal(New Date(2026, 11, 1), db.GetFirstRecordDate())
             Dim Records As List(Of DbRecord) = db.GetChannelRecords(New Date(2026, 11, 1), New Date(2026, 11, 1), 1)
-            Assert.Equal({0, 2, 1}, Records.Select(Function(Record) Record.Hour))
-            Assert.Equal({1.0, 1.0, 2.5}, Records.Select(Function(Record) Record.kWs))
-            Assert.Equal({3600, 7200}, {Records(2).FirstSecs, Records(2).LastSecs})
+            Assert.Equal({0, 1, 2}, Records.Select(Function(Record) Record.Hour))
+            Assert.Equal({2.5, 1.0, 1.0}, Records.Select(Function(Record) Record.kWs))
+            Assert.Equal({10, 3610}, {Records(0).FirstSecs, Records(0).LastSecs})
 
             db.Clear()
             Assert.Empty(db.GetChannelRecords(New Date(2026, 11, 1), New Date(2026, 11, 1), 1))
