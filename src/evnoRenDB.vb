@@ -47,18 +47,21 @@ Public Class evnoRenDB
         Dim sDate As String
         Dim dbl As Double
         Dim dtDate As DateTime
-        If rdr.Read() = True Then
-            sDate = rdr("DateTime")
-            ' DateTime holds an OLE Automation date: whole days plus a fraction, so .25 is 06:00.
-            dbl = sDate
-            dtDate = Date.FromOADate(dbl)
-        Else
-            ' An empty table yields the current time, not an error; only the log tells them apart.
-            dtDate = Now
-            MainForm.tenLog("Could not retrieve First Record Date from the DB")
-        End If
-        rdr.Close()
-        conn.Close()
+        Try
+            If rdr.Read() = True Then
+                sDate = rdr("DateTime")
+                ' DateTime holds an OLE Automation date: whole days plus a fraction, so .25 is 06:00.
+                dbl = sDate
+                dtDate = Date.FromOADate(dbl)
+            Else
+                ' An empty table yields the current time, not an error; only the log tells them apart.
+                dtDate = Now
+                MainForm.tenLog("Could not retrieve First Record Date from the DB")
+            End If
+        Finally
+            rdr.Close()
+            conn.Close()
+        End Try
         Return dtDate
 
     End Function
@@ -72,16 +75,19 @@ Public Class evnoRenDB
         Dim sDate As String
         Dim dbl As Double
         Dim dtDate As DateTime
-        If rdr.Read() = True Then
-            sDate = rdr("DateTime")
-            dbl = sDate
-            dtDate = Date.FromOADate(dbl)
-        Else
-            dtDate = Now
-            MainForm.tenLog("Could not retrieve Last Record Date from the DB")
-        End If
-        rdr.Close()
-        conn.Close()
+        Try
+            If rdr.Read() = True Then
+                sDate = rdr("DateTime")
+                dbl = sDate
+                dtDate = Date.FromOADate(dbl)
+            Else
+                dtDate = Now
+                MainForm.tenLog("Could not retrieve Last Record Date from the DB")
+            End If
+        Finally
+            rdr.Close()
+            conn.Close()
+        End Try
         Return dtDate
     End Function
 
@@ -105,27 +111,30 @@ Public Class evnoRenDB
         cmd.Parameters.AddWithValue("@LastDate", dLast)
         rdr = cmd.ExecuteReader()
         Dim resultColl As New List(Of DbRecord)
-        While rdr.Read()
-            Dim result As New DbRecord
-            result.DateTime = Date.FromOADate(rdr("DateTime"))
-            result.Year = rdr("Year")
-            result.Month = rdr("Month")
-            result.Day = rdr("Day")
-            result.Hour = rdr("Hour")
-            result.kWs = rdr("CH" & Channel.ToString & "kWs")
-            result.FirstWs = rdr("CH" & Channel.ToString & "FirstWs")
-            result.LastWs = rdr("CH" & Channel.ToString & "LastWs")
-            result.FirstSecs = rdr("CH" & Channel.ToString & "FirstSecs")
-            result.LastSecs = rdr("CH" & Channel.ToString & "LastSecs")
-            resultColl.Add(result)
-        End While
-        rdr.Close()
-        conn.Close()
+        Try
+            While rdr.Read()
+                Dim result As New DbRecord
+                result.DateTime = Date.FromOADate(rdr("DateTime"))
+                result.Year = rdr("Year")
+                result.Month = rdr("Month")
+                result.Day = rdr("Day")
+                result.Hour = rdr("Hour")
+                result.kWs = rdr("CH" & Channel.ToString & "kWs")
+                result.FirstWs = rdr("CH" & Channel.ToString & "FirstWs")
+                result.LastWs = rdr("CH" & Channel.ToString & "LastWs")
+                result.FirstSecs = rdr("CH" & Channel.ToString & "FirstSecs")
+                result.LastSecs = rdr("CH" & Channel.ToString & "LastSecs")
+                resultColl.Add(result)
+            End While
+        Finally
+            rdr.Close()
+            conn.Close()
+        End Try
         Return resultColl
     End Function
     ''' <summary>
     ''' Replaces the row for Record's Year, Month, Day and Hour by deleting it, then inserting all
-    ''' of Record. Returns rows inserted, or 0 if anything throws.
+    ''' of Record, in one transaction. Returns rows inserted, or 0 if anything throws.
     ''' </summary>
     Public Function InsertRow() As Integer
 
@@ -141,6 +150,7 @@ Public Class evnoRenDB
             Dim sDeleteText As String = SqlBuilder.ToString
             MainForm.tenDebug(sDeleteText)
             conn.Open()
+            Dim Transaction As SQLiteTransaction = conn.BeginTransaction()
             Dim DeleteCmd As New SQLiteCommand(sDeleteText, conn)
             DeleteCmd.Parameters.AddWithValue("@Year", Record(1))
             DeleteCmd.Parameters.AddWithValue("@Month", Record(2))
@@ -148,7 +158,6 @@ Public Class evnoRenDB
             DeleteCmd.Parameters.AddWithValue("@Hour", Record(4))
             Dim iResult As Integer = DeleteCmd.ExecuteNonQuery()
             MainForm.tenDebug("Delete Result=" & iResult.ToString)
-            conn.Close()
 
             'Then insert the new row at that primary key
             SqlBuilder = New StringBuilder
@@ -160,7 +169,6 @@ Public Class evnoRenDB
                 SqlBuilder = SqlBuilder.Append(",@p" & ix.ToString)
             Next ix
             SqlBuilder = SqlBuilder.Append(")")
-            conn.Open()
             Dim sInsertText As String = SqlBuilder.ToString
             MainForm.tenDebug(sInsertText)
             Dim InsertCmd As New SQLiteCommand(sInsertText, conn)
@@ -169,10 +177,13 @@ Public Class evnoRenDB
             Next ix
             iResult = InsertCmd.ExecuteNonQuery()
             MainForm.tenDebug("Insert/Replace result=" & iResult.ToString)
+            Transaction.Commit()
             conn.Close()
             Return iResult
         Catch ex As Exception
             MainForm.tenDebug("Exception in evnoRenDB.InsertRow: " & ex.Message)
+            ' Closing rolls back the delete of an unfinished replace.
+            conn.Close()
             Return 0
         End Try
 

@@ -58,4 +58,27 @@ Public Class EvnoRenDBTests
             Assert.EndsWith("Could not retrieve First Record Date from the DB", Form.lstLog.Items(Form.lstLog.Items.Count - 1))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A call that fails closes the connection, so the calls after it work.
+    ''' </summary>
+    <Fact>
+    Sub FailedCallsLeaveTheDatabaseUsable()
+        Using Form As frmMain = StartForm(Settings(MakeDatabase(CleanHours(1, 1))))
+            Dim DbPath As String = Path.Combine(Path.GetTempPath(), "ralriRex-" & Guid.NewGuid().ToString("N") & ".db3")
+            Dim Later As New evnoRenDB(DbPath)
+            Later.Record(0) = New Date(2026, 11, 1, 5, 0, 0).ToOADate()
+            Later.Record(1) = 2026
+            Later.Record(2) = 11
+            Later.Record(3) = 1
+            Later.Record(4) = 5
+            ' The monitor client has not made the table yet.
+            Assert.Equal(0, Later.InsertRow())
+            Global.evnoRenDBclient.evnoRenDBclient.RecordReadings(DbPath, {})
+            Assert.Equal(1, Later.InsertRow())
+            ' The channel fields left Nothing are stored as NULL, which the read cannot convert.
+            Assert.Throws(Of InvalidCastException)(Function() Later.GetChannelRecords(New Date(2026, 11, 1), New Date(2026, 11, 1), 1))
+            Assert.Equal(New Date(2026, 11, 1, 5, 0, 0), Later.GetFirstRecordDate())
+        End Using
+    End Sub
 End Class
