@@ -24,7 +24,6 @@ Public Class evnoRenDB
     Private rdr As SQLiteDataReader
 
     Public Sub New(DbFullPath As String)
-        Dim SqlBuilder As New StringBuilder
         conn = New SQLiteConnection()
         ' Quoting the path keeps spaces or semicolons in it from splitting the connection string.
         conn.ConnectionString = "data source=" & ControlChars.Quote & DbFullPath & ControlChars.Quote
@@ -44,15 +43,11 @@ Public Class evnoRenDB
         cmd.Connection = conn
         cmd.CommandText = "SELECT DateTime FROM HourlyData ORDER BY DateTime LIMIT 1;"
         rdr = cmd.ExecuteReader()
-        Dim sDate As String
-        Dim dbl As Double
         Dim dtDate As DateTime
         Try
             If rdr.Read() = True Then
-                sDate = rdr("DateTime")
                 ' DateTime holds an OLE Automation date: whole days plus a fraction, so .25 is 06:00.
-                dbl = sDate
-                dtDate = Date.FromOADate(dbl)
+                dtDate = Date.FromOADate(rdr("DateTime"))
             Else
                 ' An empty table yields the current time, not an error; only the log tells them apart.
                 dtDate = Now
@@ -72,14 +67,10 @@ Public Class evnoRenDB
         cmd.Connection = conn
         cmd.CommandText = "SELECT DateTime FROM HourlyData ORDER BY DateTime DESC LIMIT 1;"
         rdr = cmd.ExecuteReader()
-        Dim sDate As String
-        Dim dbl As Double
         Dim dtDate As DateTime
         Try
             If rdr.Read() = True Then
-                sDate = rdr("DateTime")
-                dbl = sDate
-                dtDate = Date.FromOADate(dbl)
+                dtDate = Date.FromOADate(rdr("DateTime"))
             Else
                 dtDate = Now
                 MainForm.tenLog("Could not retrieve Last Record Date from the DB")
@@ -162,13 +153,13 @@ Public Class evnoRenDB
             'Then insert the new row at that primary key
             SqlBuilder = New StringBuilder
             SqlBuilder.Append("INSERT into HourlyData VALUES (")
-            SqlBuilder = SqlBuilder.Append("@p0")
+            SqlBuilder.Append("@p0")
             ' @p0 to @p1995 gives 1996 values; an INSERT without a column list needs the table to
             ' have exactly that many columns.
             For ix As Integer = 1 To 1995
-                SqlBuilder = SqlBuilder.Append(",@p" & ix.ToString)
+                SqlBuilder.Append(",@p" & ix.ToString)
             Next ix
-            SqlBuilder = SqlBuilder.Append(")")
+            SqlBuilder.Append(")")
             Dim sInsertText As String = SqlBuilder.ToString
             MainForm.tenDebug(sInsertText)
             Dim InsertCmd As New SQLiteCommand(sInsertText, conn)
