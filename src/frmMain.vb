@@ -358,9 +358,7 @@ Public Class frmMain
     ''' </summary>
     Function GetSettingsPath() As String
         Dim SettingsPath As String
-        Dim ix As Integer
         SettingsPath = My.Application.Info.DirectoryPath()
-        ix = SettingsPath.IndexOf("bin")
         SettingsPath += "\" + ProgramName + ".txt"
         Return SettingsPath
     End Function
@@ -371,8 +369,6 @@ Public Class frmMain
     Friend Sub tenLog(Message As String)
         Me.lstLog.Items.Add(Format(Now(), "MM/dd HH:mm:ss ") + Message)
         tenDebug(Message)
-        If lstLog.Items.Count > 50 Then
-        End If
         Me.lstLog.SelectedIndex = Me.lstLog.Items.Count - 1
     End Sub
 
@@ -422,7 +418,7 @@ Public Class frmMain
             Row(2) = "Update"
             ix = grdMonths.Rows.Add(Row)
             grdMonths.Rows(ix).Height = 18
-            If (HourProfiles.Keys).Contains(Profile(i - 1)) Then
+            If HourProfiles.Keys.Contains(Profile(i - 1)) Then
                 grdMonths.Rows(ix).Cells(1).Style.ForeColor = Color.Black
             Else
                 grdMonths.Rows(ix).Cells(1).Style.ForeColor = Color.Red
@@ -452,7 +448,7 @@ Public Class frmMain
             Row(2) = "Update"
             ix = grdHours.Rows.Add(Row)
             grdHours.Rows(ix).Height = 18
-            If (RateProfiles.Keys).Contains(Profile(i - 1)) Then
+            If RateProfiles.Keys.Contains(Profile(i - 1)) Then
                 grdHours.Rows(ix).Cells(1).Style.ForeColor = Color.Black
             Else
                 grdHours.Rows(ix).Cells(1).Style.ForeColor = Color.Red
@@ -489,7 +485,7 @@ Public Class frmMain
         Name = NewProfileForm.txtResult.Text
         If Name.Length > 0 Then
             tenDebug("Creating new Rate Profile: " + Name)
-            If (RateProfiles.Keys).Contains(Name) Then
+            If RateProfiles.Keys.Contains(Name) Then
                 MsgBox("A Rate Profile with the name " + Name + " already exists", MsgBoxStyle.ApplicationModal, ProgramName)
                 Exit Sub
             End If
@@ -593,7 +589,7 @@ Public Class frmMain
         Rates(2) = CDbl(txtRate3.Text)
         NewProfile.Rates = Rates
 
-        If (RateProfiles.Keys).Contains(Name) Then
+        If RateProfiles.Keys.Contains(Name) Then
             ' Delete the old
             RateProfiles.Remove(Name)
         Else
@@ -602,7 +598,7 @@ Public Class frmMain
         End If
 
         tenDebug("Creating new Rate Profile: " + Name)
-        If (RateProfiles.Keys).Contains(Name) Then
+        If RateProfiles.Keys.Contains(Name) Then
             tenLog("A Rate Profile with the name " + Name + " already exists")
             Exit Sub
         End If
@@ -625,7 +621,7 @@ Public Class frmMain
         Dim Name As String
         Dim Profile As New List(Of String)
         Name = cboHourProfiles.Items(cboHourProfiles.SelectedIndex)
-        If (HourProfiles.Keys).Contains(Name) Then
+        If HourProfiles.Keys.Contains(Name) Then
             ' Delete the old
             HourProfiles.Remove(Name)
         Else
@@ -634,7 +630,7 @@ Public Class frmMain
         End If
 
         tenDebug("Creating new Hour Profile: " + Name)
-        If (HourProfiles.Keys).Contains(Name) Then
+        If HourProfiles.Keys.Contains(Name) Then
             tenLog("An Hour Profile with the name " + Name + " already exists")
             Exit Sub
         End If
@@ -666,7 +662,7 @@ Public Class frmMain
         Name = NewProfileForm.txtResult.Text
         If Name.Length > 0 Then
             tenDebug("Creating new Hour Profile: " + Name)
-            If (HourProfiles.Keys).Contains(Name) Then
+            If HourProfiles.Keys.Contains(Name) Then
                 tenLog("An Hour Profile with the name " + Name + " already exists")
                 Exit Sub
             End If
@@ -775,7 +771,7 @@ Public Class frmMain
         Name = NewProfileForm.txtResult.Text
         If Name.Length > 0 Then
             tenDebug("Creating new Cost Profile: " + Name)
-            If (CostProfiles.Keys).Contains(Name) Then
+            If CostProfiles.Keys.Contains(Name) Then
                 tenLog("A Cost Profile with the name " + Name + " already exists")
                 Exit Sub
             End If
@@ -804,7 +800,7 @@ Public Class frmMain
         Dim Name As String
         Dim Profile As New List(Of String)
         Name = cboCostProfiles.Items(cboCostProfiles.SelectedIndex)
-        If (CostProfiles.Keys).Contains(Name) Then
+        If CostProfiles.Keys.Contains(Name) Then
             ' Delete the old
             CostProfiles.Remove(Name)
         Else
@@ -813,7 +809,7 @@ Public Class frmMain
         End If
 
         tenDebug("Creating new Cost Profile: " + Name)
-        If (CostProfiles.Keys).Contains(Name) Then
+        If CostProfiles.Keys.Contains(Name) Then
             tenLog("An Cost Profile with the name " + Name + " already exists")
             Exit Sub
         End If
@@ -968,7 +964,7 @@ Public Class frmMain
             End If
             ' Row(11) holds the rate as text, so this product converts it back to a number. The
             ' cost is rounded to four places here, and TotalCost sums these rounded values.
-            Row(12) = Format((Element.kWs * Row(11)), "0.0000")
+            Row(12) = Format(Element.kWs * Row(11), "0.0000")
             TotalCost += CDbl(Row(12))
             Row(13) = Format(TotalCost, "0.0000")
 
@@ -1105,7 +1101,7 @@ Public Class frmMain
             For i = 0 To DbRecords.Count - 3
                 Back0 = DbRecords(i)
                 Back1 = DbRecords(i + 1)
-                Front0 = DbRecords((i + 2))
+                Front0 = DbRecords(i + 2)
 
                 BackDurationSecs = Back0.LastWs - Back0.FirstWs
                 MidDurationSecs = Back1.LastWs - Back1.FirstWs
