@@ -1235,7 +1235,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub btnNewVersion_Click(sender As Object, e As EventArgs) Handles btnNewVersion.Click
         Dim URL As String
-        Dim Url1 As New Process()
+        Dim Browser As New Process()
         Try
             URL = GetCurrentVersion(ProgramName)(1)
             Dim PageUri As Uri = Nothing
@@ -1244,10 +1244,10 @@ Public Class frmMain
                 tenLog("Could not display ralriRex web page.  Not a web address: " + URL)
                 Exit Sub
             End If
-            Url1.StartInfo.UseShellExecute = True
-            Url1.StartInfo.FileName = PageUri.AbsoluteUri
-            Url1.StartInfo.CreateNoWindow = True
-            Url1.Start()
+            Browser.StartInfo.UseShellExecute = True
+            Browser.StartInfo.FileName = PageUri.AbsoluteUri
+            Browser.StartInfo.CreateNoWindow = True
+            Browser.Start()
         Catch ex As Exception
             tenLog("Could not display ralriRex web page.  Ex: " + ex.Message)
         End Try
