@@ -1,6 +1,6 @@
 Public Class EvnoRenDBTests
     ''' <summary>
-    ''' Job 11: the first and last hours of the sample, and one channel's rows of one day, read
+    ''' The first and last hours of the sample, and one channel's rows of one day, read
     ''' through the evnoRenDB that the start opened.
     ''' </summary>
     <Fact>

@@ -1,6 +1,6 @@
 Public Class ProfileTests
     ''' <summary>
-    ''' Job 4: selection fills the text boxes; New copies them under a new name and refuses a taken
+    ''' Selection fills the text boxes; New copies them under a new name and refuses a taken
     ''' one; Update saves edited values; Delete asks first and keeps the last profile.
     ''' </summary>
     <Fact>
@@ -57,8 +57,8 @@ Public Class ProfileTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: 24 hours; a row's button writes the selected rate profile into that hour, a name
-    ''' selects its rate profile, and names with no rate profile are red.
+    ''' An hour profile has 24 hours; a row's button writes the selected rate profile into that
+    ''' hour, a name selects its rate profile, and names with no rate profile are red.
     ''' </summary>
     <Fact>
     Sub HourProfilesTakeTheSelectedRateProfile()
@@ -98,8 +98,8 @@ Public Class ProfileTests
     End Sub
 
     ''' <summary>
-    ''' Job 6: 12 months; a row's button writes the selected hour profile into that month, a name
-    ''' selects its hour profile, and names with no hour profile are red.
+    ''' A cost profile has 12 months; a row's button writes the selected hour profile into that
+    ''' month, a name selects its hour profile, and names with no hour profile are red.
     ''' </summary>
     <Fact>
     Sub CostProfilesTakeTheSelectedHourProfile()
@@ -141,7 +141,7 @@ Public Class ProfileTests
     End Sub
 
     ''' <summary>
-    ''' Job 7: the chosen cost profile and channel are saved and chosen again at the next start.
+    ''' The chosen cost profile and channel are saved and chosen again at the next start.
     ''' </summary>
     <Fact>
     Sub ChosenProfileAndChannelAreRestoredAtTheNextStart()

@@ -1,6 +1,6 @@
 Public Class ReportTests
     ''' <summary>
-    ''' Job 8: after another database is chosen, OpenDatabase resets the day limits and values to
+    ''' After another database is chosen, OpenDatabase resets the day limits and values to
     ''' its first and last records.
     ''' </summary>
     <Fact>
@@ -16,7 +16,7 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>
-    ''' Job 9: each hour takes its month's hour profile and its hour's rate profile, and is priced
+    ''' Each hour takes its month's hour profile and its hour's rate profile, and is priced
     ''' at the tier that the period's running total reaches, each limit inclusive.
     ''' </summary>
     <Fact>
@@ -68,7 +68,7 @@ Public Class ReportTests
     End Function
 
     ''' <summary>
-    ''' Job 10: counters that don't join are red, a missing hour blue, a short hour purple, each
+    ''' Counters that don't join are red, a missing hour blue, a short hour purple, each
     ''' with the warning line; clean hours flag nothing.
     ''' </summary>
     <Fact>

@@ -1,6 +1,6 @@
 Public Class StartTests
     ''' <summary>
-    ''' Job 1: the first start of ralriRex.exe writes the default profiles and the default database
+    ''' The first start of ralriRex.exe writes the default profiles and the default database
     ''' path; the main form that the framework creates then shows them.
     ''' </summary>
     <Fact>

@@ -5,7 +5,7 @@ Public Class VersionTests
     ReadOnly ServedFile As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "downloads", "products", "ProductVersions.xml"))
 
     ''' <summary>
-    ''' Job 2: the load offers the newer version that the server publishes, and hides the button
+    ''' The load offers the newer version that the server publishes, and hides the button
     ''' with a log line when the file can't be had.
     ''' </summary>
     <Fact>
@@ -28,7 +28,7 @@ Public Class VersionTests
     End Sub
 
     ''' <summary>
-    ''' Job 3: the product page is handed to the shell only when its URL is an absolute http or
+    ''' The product page is handed to the shell only when its URL is an absolute http or
     ''' https address.
     ''' </summary>
     <Fact>
